@@ -1,5 +1,5 @@
 <%@ Page Language="VB" MasterPageFile="~/MasterPage/NewSite.Master" AutoEventWireup="false" Inherits="Form_frmCreditApp"
-    CodeFile="frmgrouplistdetail.aspx.vb" %>
+    CodeBehind="frmgrouplistdetail.aspx.vb" %>
 
 <%@ Register assembly="AjaxControlToolkit" namespace="AjaxControlToolkit" tagprefix="cc1" %>
 

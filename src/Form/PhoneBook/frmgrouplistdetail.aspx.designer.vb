@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Partial Class Form_frmCreditApp
+Partial Public Class Form_frmCreditApp
 
     '''<summary>
     '''Head1 control.
