@@ -279,7 +279,6 @@ Partial Class Form_frmCreditApp
         End If
 
         Dim objpctLoginTran As MySqlTransaction
-        objpctLoginTran = Common.Conn.BeginTransaction
         Try
 
             mstrSQLCmd = "insert into tpsms.contactheader (groupname)" & _
@@ -292,9 +291,7 @@ Partial Class Form_frmCreditApp
             If intReturnVal = 0 Then
                 Throw New Exception("Data insertion failed.Please contact MIS Administrator!")
             End If
-            objpctLoginTran.Commit()
         Catch ex As Exception
-            objpctLoginTran.Rollback()
             Throw ex
         End Try
 
@@ -316,7 +313,6 @@ Partial Class Form_frmCreditApp
         End If
 
         Dim objpctLoginTran As MySqlTransaction
-        objpctLoginTran = Common.Conn.BeginTransaction
         Try
             vstrGroupID = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
             objQueryCriteria.Add("?groupname", vstrGroupName)
@@ -351,9 +347,7 @@ Partial Class Form_frmCreditApp
                 
             End If
             
-            objpctLoginTran.Commit()
         Catch ex As Exception
-            objpctLoginTran.Rollback()
             Throw ex
         End Try
 
@@ -375,7 +369,6 @@ Partial Class Form_frmCreditApp
         End If
 
         Dim objpctLoginTran As MySqlTransaction
-        objpctLoginTran = Common.Conn.BeginTransaction
         Try
             vstrGroupID = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
             objQueryCriteria.Add("?groupname", vstrGroupName)
@@ -406,14 +399,11 @@ Partial Class Form_frmCreditApp
                     End If
 
                 Next
-                objpctLoginTran.Commit()
             Else
-                objpctLoginTran.Rollback()
                 Throw New Exception("Can't find the group ID.Please contact MIS Administrator!")
             End If
 
         Catch ex As Exception
-            objpctLoginTran.Rollback()
             Throw ex
         End Try
 
