@@ -9,7 +9,7 @@
     <asp:Repeater ID="rptGroupList" runat="server">
         <HeaderTemplate><ul></HeaderTemplate>
         <ItemTemplate>
-            <li><asp:HyperLink ID="lnkGroup" runat="server" Text='<%# Eval("groupname") %>'
+            <li><asp:HyperLink ID="lnkGroup" runat="server" Text='<%# HttpUtility.HtmlEncode(Eval("groupname")) %>'
                 NavigateUrl='<%# "frmgrouplistdetail.aspx?name=" & HttpUtility.UrlEncode(Eval("groupname")) %>'></asp:HyperLink></li>
         </ItemTemplate>
         <FooterTemplate></ul></FooterTemplate>
