@@ -32,7 +32,7 @@ start() {
     setsid mysqld_safe >"$run/mysqld.log" 2>&1 < /dev/null &
     for _ in $(seq 60); do mysqladmin ping --silent >/dev/null 2>&1 && break; sleep 1; done
   fi
-  mysql < "$here/db/tpsms.sql"
+  for f in "$here/db/tpsms.sql" "$here/stubs/ehr.sql" "$here/stubs/bbs.sql"; do mysql < "$f"; done
   dotnet build "$here/src/App.vbproj" -nologo -v q
   stop
   (cd "$run" && PATH="$here/stubs:$PATH" setsid fastcgi-mono-server4 --applications=/:"$here/src" \
