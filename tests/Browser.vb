@@ -7,7 +7,7 @@ Imports System.Text.RegularExpressions
 Public Class Browser
 
     Public Shared ReadOnly Site As New Uri(If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/"))
-    Private ReadOnly Client As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer}) With {.Timeout = TimeSpan.FromMinutes(5)}
+    Private Client As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer}) With {.Timeout = TimeSpan.FromMinutes(5)}
     Public Html As String = ""
     Public Address As Uri
 
@@ -18,12 +18,38 @@ Public Class Browser
         Return b
     End Function
 
+    ' Another window of the same browser, sharing its cookies.
+    Public Function OpenWindow(ByVal path As String) As Browser
+        Dim w As New Browser With {.Client = Client}
+        w.Open(path)
+        Return w
+    End Function
+
     Public Sub Open(ByVal path As String)
         Take(Client.GetAsync(New Uri(Site, path)).Result)
     End Sub
 
-    ' Posts the form back with the given field values (short control IDs and values, in pairs).
+    ' Posts the form back with the given field values (short control IDs and values, in pairs);
+    ' a button "" posts back with no button, as the windows do to their opener.
     Public Sub Click(ByVal button As String, ParamArray fieldValues() As String)
+        Post(FormFields(button, fieldValues), Nothing)
+    End Sub
+
+    Public Sub Upload(ByVal button As String, ByVal fileField As String, ByVal file As String)
+        Dim content As New MultipartFormDataContent
+        For Each field In FormFields(button, {})
+            content.Add(New StringContent(field.Value), field.Key)
+        Next
+        content.Add(New ByteArrayContent(IO.File.ReadAllBytes(file)), FullName(fileField), IO.Path.GetFileName(file))
+        Post(Nothing, content)
+    End Sub
+
+    ' The full name of the check box in the table row that shows the text.
+    Public Function CheckBoxInRow(ByVal rowText As String) As String
+        Return Regex.Match(Html, "<tr>((?!</tr>).)*name=""([^""]*)""((?!</tr>).)*>" & Regex.Escape(rowText) & "<", RegexOptions.Singleline).Groups(2).Value
+    End Function
+
+    Private Function FormFields(ByVal button As String, ByVal fieldValues() As String) As Dictionary(Of String, String)
         Dim fields As New Dictionary(Of String, String)
         For Each tag As Match In Regex.Matches(Html, "<input [^>]*>")
             Dim type As String = Attr(tag.Value, "type"), name As String = Attr(tag.Value, "name")
@@ -38,11 +64,15 @@ Public Class Browser
         Next
         If button.StartsWith("__doPostBack:") Then
             fields("__EVENTTARGET") = FullName(button.Substring(13))
-        Else
+        ElseIf button <> "" Then
             fields(FullName(button)) = "x"
         End If
+        Return fields
+    End Function
+
+    Private Sub Post(ByVal fields As Dictionary(Of String, String), ByVal content As HttpContent)
         Dim action As String = WebUtility.HtmlDecode(Regex.Match(Html, "<form [^>]*action=""([^""]*)""").Groups(1).Value)
-        Take(Client.PostAsync(New Uri(Address, action), New FormUrlEncodedContent(fields)).Result)
+        Take(Client.PostAsync(New Uri(Address, action), If(content, New FormUrlEncodedContent(fields))).Result)
     End Sub
 
     ' The text of a control: a label's text, a text box's value.
