@@ -278,7 +278,6 @@ Partial Class Form_frmCreditApp
             Common.Conn.Open()
         End If
 
-        Dim objpctLoginTran As MySqlTransaction
         Try
 
             mstrSQLCmd = "insert into tpsms.contactheader (groupname)" & _
@@ -312,7 +311,6 @@ Partial Class Form_frmCreditApp
             Common.Conn.Open()
         End If
 
-        Dim objpctLoginTran As MySqlTransaction
         Try
             vstrGroupID = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
             objQueryCriteria.Add("?groupname", vstrGroupName)
@@ -368,7 +366,6 @@ Partial Class Form_frmCreditApp
             Common.Conn.Open()
         End If
 
-        Dim objpctLoginTran As MySqlTransaction
         Try
             vstrGroupID = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
             objQueryCriteria.Add("?groupname", vstrGroupName)
