@@ -90,8 +90,8 @@ Public Class Browser
     End Function
 
     Private Function FullName(ByVal id As String) As String
-        Dim m As Match = Regex.Match(Html, "name=""([^""]*\$)?" & Regex.Escape(id) & """")
-        Return If(m.Success, WebUtility.HtmlDecode(m.Value.Substring(6, m.Value.Length - 7)), id)
+        Dim m As Match = Regex.Match(Html, "name=""((?:[^""]*\$)?" & Regex.Escape(id) & ")""")
+        Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value), id)
     End Function
 
     Private Sub Take(ByVal response As HttpResponseMessage)

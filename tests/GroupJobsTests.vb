@@ -10,8 +10,9 @@ Public Class GroupJobsTests
         Return "Group " & Guid.NewGuid.ToString("N").Substring(0, 10)
     End Function
 
-    Private Shared Function Numbers(ByVal b As Browser) As List(Of String)
-        Return b.Items("lstContactList").Select(Function(i) i.Value).ToList()
+    ' The numbers in the contact list, as shown.
+    Private Shared Function Numbers(ByVal b As Browser) As String()
+        Return b.Items("lstContactList").Select(Function(i) i.Value).ToArray()
     End Function
 
     ' Opens a new group form, adds the numbers (after the country code 60) and saves it as the given name.
@@ -33,12 +34,12 @@ Public Class GroupJobsTests
         Assert.Equal("65", b.Text("lblNetworkPick"))
         b.Click("btnAddList", "txtNumber", "1234567")
         b.Click("btnAddList", "txtNumber", "7654321")
-        Assert.Equal({"651234567", "657654321"}, b.Items("lstContactList").Select(Function(i) i.Value).ToArray())
+        Assert.Equal({"651234567", "657654321"}, Numbers(b))
         Assert.Equal("Total Contact: 2", b.Text("lblCountList"))
         Assert.Equal("", b.Text("txtNumber"))
 
         b.Click("btnRemove", "lstContactList", "")
-        Assert.Equal({"657654321"}, b.Items("lstContactList").Select(Function(i) i.Value).ToArray())
+        Assert.Equal({"657654321"}, Numbers(b))
         Assert.Equal("Total Contact: 1", b.Text("lblCountList"))
     End Sub
 
@@ -96,7 +97,7 @@ Public Class GroupJobsTests
         SavedGroup(name, "5555")
         Dim b As Browser = Browser.SignedIn("guest")
         b.Open(Page & Uri.EscapeDataString(name))
-        Assert.Equal({"605555"}, b.Items("lstContactList").Select(Function(i) i.Value).ToArray())
+        Assert.Equal({"605555"}, Numbers(b))
         Assert.Equal(name, b.Text("txtGroupName"))
         For Each hidden As String In {"btnAdd", "btnDelete", "btnNew", "btnAddList", "btnRemove", "txtNumber", "ddlNetwork", "btnEHR"}
             Assert.DoesNotContain("$" & hidden & """", b.Html)
