@@ -515,7 +515,7 @@ Partial Class Form_frmCreditApp
             Dim lvcSQLCmmd As New MySqlCommand
             Dim strSQLCommand As String = ""
 
-            txtGroupName.Text = strName
+            txtGroupName.Text = vstrGroupName
 
             strSQLCommand = "SELECT groupid FROM tpsms.contactheader where groupname=?groupname limit 1"
 
