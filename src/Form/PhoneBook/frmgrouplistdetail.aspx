@@ -1,4 +1,4 @@
-<%@ Page Language="VB" MasterPageFile="~/MasterPage/NewSite.Master" AutoEventWireup="false" Inherits="Form_frmCreditApp"
+<%@ Page Language="VB" MasterPageFile="~/MasterPage/NewSite.Master" AutoEventWireup="false" Inherits="Form_frmgrouplistdetail"
     CodeBehind="frmgrouplistdetail.aspx.vb" %>
 
 <%@ Register assembly="AjaxControlToolkit" namespace="AjaxControlToolkit" tagprefix="cc1" %>

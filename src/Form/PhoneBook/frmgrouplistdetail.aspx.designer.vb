@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Partial Public Class Form_frmCreditApp
+Partial Public Class Form_frmgrouplistdetail
 
     '''<summary>
     '''Head1 control.

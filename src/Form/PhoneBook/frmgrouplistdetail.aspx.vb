@@ -8,7 +8,7 @@ Imports System.Data.Common
 Imports System.Xml
 Imports System.Math
 
-Partial Class Form_frmCreditApp
+Partial Class Form_frmgrouplistdetail
     Inherits System.Web.UI.Page
 
     Dim strGroupName As String = ""
