@@ -3,7 +3,6 @@ Imports MySql.Data.MySqlClient
 Imports System.Data
 Imports System.Data.OleDb
 Imports System.IO
-Imports System.Diagnostics
 Imports System.Data.Common
 Imports System.Xml
 Imports System.Math
@@ -11,13 +10,8 @@ Imports System.Math
 Partial Class Form_frmgrouplistdetail
     Inherits System.Web.UI.Page
 
-    Dim strGroupName As String = ""
     Dim strName As String = ""
-    Dim strNo As String = ""
-    Dim strType As String = ""
     Dim Common As New cCommon
-    Dim Process1 As New Process
-    Dim mdsTemp As New DataSet
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
@@ -96,9 +90,6 @@ Partial Class Form_frmgrouplistdetail
         Dim lvobjResultAdapter As New DataTable
         Dim lvobjQueryCriteria As New Hashtable
 
-        Dim strSqlSmsCurrentTable As New DataTable
-
-        Dim lvcSQLCmmd As New MySqlCommand
         Dim strSQLCommand As String = ""
 
         txtGroupName.Text = vstrGroupName
@@ -510,9 +501,6 @@ Partial Class Form_frmgrouplistdetail
             Dim lvobjResultAdapter As New DataTable
             Dim lvobjQueryCriteria As New Hashtable
 
-            Dim strSqlSmsCurrentTable As New DataTable
-
-            Dim lvcSQLCmmd As New MySqlCommand
             Dim strSQLCommand As String = ""
 
             txtGroupName.Text = vstrGroupName
@@ -623,8 +611,6 @@ Partial Class Form_frmgrouplistdetail
         Dim strScript As String = ""
         Dim strNewPath As String = ""
 
-        strNewPath = ""
-
         strNewPath = "frmSelContacteHR.aspx"
 
         strScript = "<script language='javascript'> window.open( '" & strNewPath & "','_blank', 'menubar=0,toolbar=0, scrollbars=1, resizable=1,width=900, height=520,left=80,top=120');</script>"
@@ -635,8 +621,6 @@ Partial Class Form_frmgrouplistdetail
         Dim strScript As String = ""
         Dim strNewPath As String = ""
 
-        strNewPath = ""
-
         strNewPath = "frmSelContactCust.aspx"
 
         strScript = "<script language='javascript'> window.open( '" & strNewPath & "','_blank', 'menubar=0,toolbar=0, scrollbars=1, resizable=1,width=1020, height=705');</script>"
@@ -646,8 +630,6 @@ Partial Class Form_frmgrouplistdetail
     Protected Sub btnImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnImport.Click
         Dim strScript As String = ""
         Dim strNewPath As String = ""
-
-        strNewPath = ""
 
         strNewPath = "frmImport.aspx"
 
