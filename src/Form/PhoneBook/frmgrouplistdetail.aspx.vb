@@ -27,7 +27,7 @@ Partial Class Form_frmgrouplistdetail
 
 
                 vbAuthorise = Common.CheckAuthority(Session("ID"), "SMS_PHONEBOOK_EDIT")
-                strName = Request.QueryString("name").ToString.Trim
+                strName = Request.QueryString("name").Trim
 
                 If strName = "" Then
                     addNewGroupForm()
@@ -178,7 +178,7 @@ Partial Class Form_frmgrouplistdetail
             Common.Conn.Open()
         End If
 
-        vstrGroupName = txtGroupName.Text.ToString.Trim()
+        vstrGroupName = txtGroupName.Text.Trim()
         Dim objDeleteTran As MySqlTransaction
 
         objDeleteTran = Common.Conn.BeginTransaction
@@ -446,7 +446,7 @@ Partial Class Form_frmgrouplistdetail
 
         If checkValidData() = False Then Return
 
-        vstrGroupName = txtGroupName.Text.ToString.Trim
+        vstrGroupName = txtGroupName.Text.Trim
 
         If checkGroupNameNoExist(vstrGroupName) = False Then Return
 
@@ -484,7 +484,7 @@ Partial Class Form_frmgrouplistdetail
 
     Private Function checkValidData() As Boolean
 
-        If txtGroupName.Text.ToString.Trim = "" Then
+        If txtGroupName.Text.Trim = "" Then
             lblErrMsg.Text = "Please key in group name first!"
             Return False
         End If
@@ -541,7 +541,7 @@ Partial Class Form_frmgrouplistdetail
 
                 lstContactList.Items.Insert(lstContactList.Items.Count, newLstItem)
             Else
-                Throw New Exception("" & strMobNo & " has been added.")
+                Throw New Exception(strMobNo & " has been added.")
             End If
 
             
@@ -660,7 +660,7 @@ Partial Class Form_frmgrouplistdetail
         Dim vstrNo() As String
         Dim vstrFilePath As String = ""
 
-        Dim itmListBox As Object
+        Dim itmListBox As ListItem
 
         arrSeparator(0) = "/"
 
@@ -723,7 +723,7 @@ Partial Class Form_frmgrouplistdetail
         Dim vstrNo() As String
         Dim vstrFilePath As String = ""
 
-        Dim itmListBox As Object
+        Dim itmListBox As ListItem
 
         arrSeparator(0) = "/"
 
@@ -785,7 +785,7 @@ Partial Class Form_frmgrouplistdetail
         Dim vstrNo() As String
         Dim vstrFilePath As String = ""
 
-        Dim itmListBox As Object
+        Dim itmListBox As ListItem
 
         arrSeparator(0) = "/"
 
@@ -837,7 +837,7 @@ Partial Class Form_frmgrouplistdetail
     End Sub
 
     Private Sub countContactList()
-        lblCountList.Text = "Total Contact: " & lstContactList.Items.Count.ToString.Trim
+        lblCountList.Text = "Total Contact: " & lstContactList.Items.Count.ToString
 
     End Sub
 
