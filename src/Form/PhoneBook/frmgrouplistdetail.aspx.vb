@@ -293,8 +293,8 @@ Partial Class Form_frmgrouplistdetail
         Dim objQueryCriteria As New Hashtable
         Dim intReturnVal As Integer = 0
         Dim strRecpientNo As String
-        Dim vstrGroupID As String = ""
-        Dim strSQLResultAdapter As New DataTable
+        Dim mstrGroupIDSQLCmd As String = ""
+        Dim objSQLResultAdapter As New DataTable
         Dim vintNumSQL As Integer = 0
         Dim iLoop As Integer
 
@@ -303,12 +303,12 @@ Partial Class Form_frmgrouplistdetail
         End If
 
         Try
-            vstrGroupID = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
+            mstrGroupIDSQLCmd = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
             objQueryCriteria.Add("?groupname", vstrGroupName)
-            Common.execReader(vstrGroupID, objQueryCriteria, strSQLResultAdapter)
+            Common.execReader(mstrGroupIDSQLCmd, objQueryCriteria, objSQLResultAdapter)
             objQueryCriteria.Clear()
 
-            If strSQLResultAdapter.Rows.Count > 0 Then
+            If objSQLResultAdapter.Rows.Count > 0 Then
                 For iLoop = 0 To lstContactList.Items.Count - 1
 
                     If lstContactList.Items(iLoop).Value = "" Then
@@ -320,7 +320,7 @@ Partial Class Form_frmgrouplistdetail
 
                     mstrSQLCmd = "insert into tpsms.contactdetails (groupid,recipientid,contactno) " & _
                                 " values (?groupid,?recipientid,?contactno) "
-                    objQueryCriteria.Add("?groupid", strSQLResultAdapter.Rows(0).Item("groupid"))
+                    objQueryCriteria.Add("?groupid", objSQLResultAdapter.Rows(0).Item("groupid"))
                     objQueryCriteria.Add("?recipientid", strRecpientNo)
                     objQueryCriteria.Add("?contactno", lstContactList.Items(iLoop).Text)
                     intReturnVal = Common.execNonQuery(mstrSQLCmd, objQueryCriteria)
@@ -348,8 +348,8 @@ Partial Class Form_frmgrouplistdetail
         Dim objQueryCriteria As New Hashtable
         Dim intReturnVal As Integer = 0
         Dim strRecpientNo As String
-        Dim vstrGroupID As String = ""
-        Dim strSQLResultAdapter As New DataTable
+        Dim mstrGroupIDSQLCmd As String = ""
+        Dim objSQLResultAdapter As New DataTable
         Dim vintNumSQL As Integer = 0
         Dim iLoop As Integer
 
@@ -358,13 +358,13 @@ Partial Class Form_frmgrouplistdetail
         End If
 
         Try
-            vstrGroupID = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
+            mstrGroupIDSQLCmd = "SELECT groupid FROM tpsms.contactheader c where  groupname=?groupname limit 1"
             objQueryCriteria.Add("?groupname", vstrGroupName)
-            Common.execReader(vstrGroupID, objQueryCriteria, strSQLResultAdapter)
+            Common.execReader(mstrGroupIDSQLCmd, objQueryCriteria, objSQLResultAdapter)
             objQueryCriteria.Clear()
 
-            If strSQLResultAdapter.Rows.Count > 0 Then
-                deletePreRecord(strSQLResultAdapter.Rows(0).Item("groupid"))
+            If objSQLResultAdapter.Rows.Count > 0 Then
+                deletePreRecord(objSQLResultAdapter.Rows(0).Item("groupid"))
                 For iLoop = 0 To lstContactList.Items.Count - 1
 
                 If lstContactList.Items(iLoop).Value = "" Then
@@ -376,7 +376,7 @@ Partial Class Form_frmgrouplistdetail
 
                     mstrSQLCmd = "insert into tpsms.contactdetails (groupid,recipientid,contactno) " & _
                                 " values (?groupid,?recipientid,?contactno) "
-                    objQueryCriteria.Add("?groupid", strSQLResultAdapter.Rows(0).Item("groupid"))
+                    objQueryCriteria.Add("?groupid", objSQLResultAdapter.Rows(0).Item("groupid"))
                     objQueryCriteria.Add("?recipientid", strRecpientNo)
                     objQueryCriteria.Add("?contactno", lstContactList.Items(iLoop).Text)
                     intReturnVal = Common.execNonQuery(mstrSQLCmd, objQueryCriteria)
@@ -420,17 +420,17 @@ Partial Class Form_frmgrouplistdetail
     Private Function checkNewNo(ByVal vstrGroupID As String, ByVal vstrRicipientID As String) As Boolean
         Dim mstrSQLCmd As String = ""
         Dim objQueryCriteria As New Hashtable
-        Dim strSQLResultAdapter As New DataTable
+        Dim objSQLResultAdapter As New DataTable
 
         mstrSQLCmd = "SELECT groupid FROM tpsms.contactdetails where groupid=?groupid " & _
                       " and recipientid=?recipientid limit 1"
 
         objQueryCriteria.Add("?groupid", vstrGroupID)
         objQueryCriteria.Add("?recipientid", vstrRicipientID)
-        Common.execReader(mstrSQLCmd, objQueryCriteria, strSQLResultAdapter)
+        Common.execReader(mstrSQLCmd, objQueryCriteria, objSQLResultAdapter)
         objQueryCriteria.Clear()
 
-        If strSQLResultAdapter.Rows.Count > 0 Then
+        If objSQLResultAdapter.Rows.Count > 0 Then
             Return False
         Else
             Return True
@@ -653,7 +653,7 @@ Partial Class Form_frmgrouplistdetail
 
         Dim ds As New DataSet
         Dim arrSeparator As String() = New String(0) {}
-        Dim strCheckExist As Boolean = False
+        Dim blnCheckExist As Boolean = False
         Dim outerLoop, innerLoop1, innerLoop2 As Integer
 
         Dim strContactNo As String
@@ -681,15 +681,15 @@ Partial Class Form_frmgrouplistdetail
                     vstrNo = strContactNo.Split(arrSeparator, StringSplitOptions.RemoveEmptyEntries)
 
                     For innerLoop1 = 0 To vstrNo.Length - 1
-                        strCheckExist = False
+                        blnCheckExist = False
                         For innerLoop2 = 0 To lstContactList.Items.Count - 1
 
                             If lstContactList.Items(innerLoop2).Text = vstrNo(innerLoop1) Then
-                                strCheckExist = True
+                                blnCheckExist = True
                             End If
                         Next innerLoop2
 
-                        If strCheckExist = False Then
+                        If blnCheckExist = False Then
 
                             itmListBox = New ListItem
                             itmListBox.Text = vstrNo(innerLoop1)
@@ -716,7 +716,7 @@ Partial Class Form_frmgrouplistdetail
 
         Dim ds As New DataSet
         Dim arrSeparator As String() = New String(0) {}
-        Dim strCheckExist As Boolean = False
+        Dim blnCheckExist As Boolean = False
         Dim outerLoop, innerLoop1, innerLoop2 As Integer
 
         Dim strContactNo As String
@@ -744,15 +744,15 @@ Partial Class Form_frmgrouplistdetail
                     vstrNo = strContactNo.Split(arrSeparator, StringSplitOptions.RemoveEmptyEntries)
 
                     For innerLoop1 = 0 To vstrNo.Length - 1
-                        strCheckExist = False
+                        blnCheckExist = False
                         For innerLoop2 = 0 To lstContactList.Items.Count - 1
 
                             If lstContactList.Items(innerLoop2).Text = vstrNo(innerLoop1) Then
-                                strCheckExist = True
+                                blnCheckExist = True
                             End If
                         Next innerLoop2
 
-                        If strCheckExist = False Then
+                        If blnCheckExist = False Then
 
                             itmListBox = New ListItem
                             itmListBox.Text = vstrNo(innerLoop1)
@@ -778,7 +778,7 @@ Partial Class Form_frmgrouplistdetail
 
         Dim ds As New DataSet
         Dim arrSeparator As String() = New String(0) {}
-        Dim strCheckExist As Boolean = False
+        Dim blnCheckExist As Boolean = False
         Dim outerLoop, innerLoop1, innerLoop2 As Integer
 
         Dim strContactNo As String
@@ -806,15 +806,15 @@ Partial Class Form_frmgrouplistdetail
                     vstrNo = strContactNo.Split(arrSeparator, StringSplitOptions.RemoveEmptyEntries)
 
                     For innerLoop1 = 0 To vstrNo.Length - 1
-                        strCheckExist = False
+                        blnCheckExist = False
                         For innerLoop2 = 0 To lstContactList.Items.Count - 1
 
                             If lstContactList.Items(innerLoop2).Text = vstrNo(innerLoop1) Then
-                                strCheckExist = True
+                                blnCheckExist = True
                             End If
                         Next innerLoop2
 
-                        If strCheckExist = False Then
+                        If blnCheckExist = False Then
 
                             itmListBox = New ListItem
                             itmListBox.Text = vstrNo(innerLoop1)
