@@ -39,7 +39,7 @@ Partial Class Form_frmgrouplistdetail
                     countContactList()
                 End If
 
-                PopulateDll()
+                PopulateDdl()
                 AutoSelectDtl()
             Else
                 getFrPopUp()
@@ -109,7 +109,7 @@ Partial Class Form_frmgrouplistdetail
        
     End Sub
 
-    Private Sub PopulateDll()
+    Private Sub PopulateDdl()
 
         Dim tmpDdlTable As New DataTable
 
@@ -150,7 +150,7 @@ Partial Class Form_frmgrouplistdetail
         ddlNetwork.Items.Clear()
 
         ClearErrMsg()
-        PopulateDll()
+        PopulateDdl()
 
         AutoSelectDtl()
         txtGroupName.Text = ""
@@ -646,7 +646,7 @@ Partial Class Form_frmgrouplistdetail
 
         getCustNoFrmXML()
         geteHRNoFrmXML()
-        getNoFrmExecl()
+        getNoFrmExcel()
     End Sub
 
     Private Sub getCustNoFrmXML()
@@ -774,7 +774,7 @@ Partial Class Form_frmgrouplistdetail
 
     End Sub
 
-    Private Sub getNoFrmExecl()
+    Private Sub getNoFrmExcel()
 
         Dim ds As New DataSet
         Dim arrSeparator As String() = New String(0) {}
